@@ -9,7 +9,7 @@ Public Class CapButton
             Return Label1.Text
         End Get
         Set(ByVal value As String)
-            Label1.Text = GetString(value)
+            Label1.Text = Translation.Translate(value)
         End Set
     End Property
 
@@ -34,12 +34,12 @@ Public Class CapButton
         End Set
     End Property
 
-    Private Sub CapButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub CapButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown, Label1.MouseDown, Label2.MouseDown
         Timer1.Enabled = True
         Me.BackColor = Color.Gray
     End Sub
 
-    Private Sub CapButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
+    Private Sub CapButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp, Label1.MouseUp, Label2.MouseUp
         Timer1.Enabled = False
         Me.BackColor = Color.White
     End Sub
@@ -47,7 +47,7 @@ Public Class CapButton
     Private Sub CapButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Label1.Font = Me.Font
         ' Value text is one and a half times the caption size, so 10 pt gives 15 pt.
-        Label2.Font = New Font(Me.Font.Name, Me.Font.Size * 1.5, FontStyle.Bold)
+        Label2.Font = New Font(Me.Font.Name, CSng(Me.Font.Size * 1.5), FontStyle.Bold)
     End Sub
 
     Private Sub CapButton_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize

@@ -149,8 +149,58 @@ Public Class DataTransfer
 
     End Sub
 
+    ''' <summary>
+    ''' Unless a transfer is copying or complete, the status follows whether the flash drive is in;
+    ''' the picture of the status shows and the others hide.
+    ''' </summary>
+    Public Sub ShowStatus()
+        If fMain.fDTstatus < fMain.FlashDTStatus.flashcopying Then
+            If Directory.Exists("\Hard Disk\") Then
+                fMain.fDTstatus = fMain.FlashDTStatus.flashnopendingtransfer
+            Else
+                fMain.fDTstatus = fMain.FlashDTStatus.noflashnopendingtransfer
+            End If
+        End If
+        Select Case fMain.fDTstatus
+            Case fMain.FlashDTStatus.noflashnopendingtransfer
+                lblDT2.Text = Translation.Translate("NO FLASH DRIVE")
+                lblDT3.Text = Translation.Translate("Insert the flash drive.")
+            Case fMain.FlashDTStatus.flashnopendingtransfer
+                lblDT2.Text = Translation.Translate("FLASH DRIVE IN")
+                lblDT3.Text = Translation.Translate("Tap the picture to transfer.")
+            Case fMain.FlashDTStatus.complete, fMain.FlashDTStatus.completeinstallvm
+                lblDT2.Text = Translation.Translate("TRANSFER COMPLETE")
+                lblDT3.Text = Translation.Translate("Remove the flash drive.")
+        End Select
+        PictureBoxDTNoflashnotransfer.Visible = (fMain.fDTstatus = fMain.FlashDTStatus.noflashnopendingtransfer)
+        PictureBoxDTFlashNoTransfer.Visible = (fMain.fDTstatus = fMain.FlashDTStatus.flashnopendingtransfer)
+        PictureBoxDTFlashCopyingFiles.Visible = (fMain.fDTstatus = fMain.FlashDTStatus.flashcopying)
+        PictureBoxDTComplete.Visible = (fMain.fDTstatus >= fMain.FlashDTStatus.complete)
+        PictureBoxDTFlashException.Visible = PictureBoxDTFlashException.Visible And PictureBoxDTFlashCopyingFiles.Visible
+        PictureBoxDTFlashPendingtransfer.Visible = False
+        PictureBoxDTWatingtoeject.Visible = False
+        PictureBoxDTNoflashpendingtransfer.Visible = False
+        btnExit.Enabled = PictureBoxDTComplete.Visible
+        fMain.GpsControl1.PictureBoxFlashIn.Visible = PictureBoxDTFlashCopyingFiles.Visible
+    End Sub
+
+    ''' <summary>
+    ''' Takes in the desktop's reply folder, if the flash drive holds one: its files go into the
+    ''' data folder, and the update package to the root folder.
+    ''' </summary>
+    Private Sub ReceiveDesktopReply()
+        For Each reply As String In Directory.GetDirectories("\Hard Disk\", "*" & Settings.DeviceID & "Desktop")
+            DirectoryCopy(reply, AppPath & mGlobal.version, True)
+            If File.Exists(AppPath & mGlobal.version & "\VitalsMobileflashdt.cab") Then
+                FileMoveSafe(AppPath & mGlobal.version & "\VitalsMobileflashdt.cab", "\VitalsMobileflashdt.cab")
+            End If
+        Next
+    End Sub
+
     Private Sub PictureBoxDTFlashNoTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBoxDTFlashNoTransfer.Click
 
+        ReceiveDesktopReply()
+        DeleteOlderFolders()
         Try
             ' The transfer ID starts with a 14-digit timestamp, so transfer folders sort by
             ' creation time.
@@ -182,6 +232,21 @@ Public Class DataTransfer
         Catch ex As Exception
 
         End Try
+
+        ' A failed copy stays flashcopying, so that Back removes the partial folders.
+        If DirectoryCopy(AppPath & mGlobal.version, "\Hard Disk\" & Settings.fDTID & "\Data", True) Then
+            If File.Exists("\VitalsMobileflashdt.cab") Then
+                fMain.fDTstatus = fMain.FlashDTStatus.completeinstallvm
+            Else
+                fMain.fDTstatus = fMain.FlashDTStatus.complete
+            End If
+            btnCancel.Text = "Back"
+        Else
+            lblDT2.Text = Translation.Translate("TRANSFER FAILED")
+            lblDT3.Text = ""
+            PictureBoxDTFlashException.Visible = True
+        End If
+        ShowStatus()
     End Sub
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
@@ -209,7 +274,7 @@ Public Class DataTransfer
         End If
 
 
-        fMain.Close()
+        frmMain.Close()
 
 
     End Sub
@@ -222,40 +287,31 @@ Public Class DataTransfer
         Dim Sourcefile As String
         Dim Destinationfile As String
 
-        Sourcefile = AppPath & version & "\activities.txt"
-        Destinationfile = AppPath & version & "\activities.bak"
+        Sourcefile = AppPath & mGlobal.version & "\activities.txt"
+        Destinationfile = AppPath & mGlobal.version & "\activities.bak"
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)
 
 
         End If
 
-        Sourcefile = AppPath & version & "\fields.txt"
-        Destinationfile = AppPath & version & "\fields.bak"
+        Sourcefile = AppPath & mGlobal.version & "\fields.txt"
+        Destinationfile = AppPath & mGlobal.version & "\fields.bak"
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)
 
 
         End If
 
-        Sourcefile = AppPath & version & "\gps.txt"
-        Destinationfile = AppPath & version & "\gps.bak"
+        Sourcefile = AppPath & mGlobal.version & "\gps.txt"
+        Destinationfile = AppPath & mGlobal.version & "\gps.bak"
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)
 
 
         End If
-        Sourcefile = AppPath & version & "\history.txt"
-        Destinationfile = AppPath & version & "\history.bak"
-        If File.Exists(Sourcefile) Then
-            FileMoveSafe(Sourcefile, Destinationfile)
-
-
-        End If
-
-
-        Sourcefile = AppPath & version & "\remarks.txt"
-        Destinationfile = AppPath & version & "\remarks.bak"
+        Sourcefile = AppPath & mGlobal.version & "\history.txt"
+        Destinationfile = AppPath & mGlobal.version & "\history.bak"
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)
 
@@ -263,15 +319,24 @@ Public Class DataTransfer
         End If
 
 
-        Sourcefile = AppPath & version & "\strings.English.txt"
-        Destinationfile = AppPath & version & "\strings.English.bak"
+        Sourcefile = AppPath & mGlobal.version & "\remarks.txt"
+        Destinationfile = AppPath & mGlobal.version & "\remarks.bak"
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)
 
 
         End If
-        Sourcefile = AppPath & version & "\valves.txt"
-        Destinationfile = AppPath & version & "\valves.bak"
+
+
+        Sourcefile = AppPath & mGlobal.version & "\strings.English.txt"
+        Destinationfile = AppPath & mGlobal.version & "\strings.English.bak"
+        If File.Exists(Sourcefile) Then
+            FileMoveSafe(Sourcefile, Destinationfile)
+
+
+        End If
+        Sourcefile = AppPath & mGlobal.version & "\valves.txt"
+        Destinationfile = AppPath & mGlobal.version & "\valves.bak"
 
         If File.Exists(Sourcefile) Then
             FileMoveSafe(Sourcefile, Destinationfile)

@@ -12,7 +12,7 @@ Public Class StartButton
         Set(ByVal Value As String)
             If Value <> pCaption Then
                 pCaption = Value
-                Me.Tag = GetString(Value)
+                Me.Tag = Translation.Translate(Value)
                 Me.Refresh()
             End If
         End Set

@@ -17,7 +17,7 @@ Public Class TapButton
             ' redrawn.
             If Value <> pCaption Then
                 pCaption = Value
-                Me.Tag = GetString(Value)
+                Me.Tag = Translation.Translate(Value)
                 Me.Refresh()
             End If
         End Set

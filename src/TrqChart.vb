@@ -39,7 +39,7 @@ Partial Public Class TrqChart
     Public Sub LoadChart(ByVal FileName As String)
         On Error GoTo L0
 
-        Dim SR As New IO.StreamReader(AppPath & version & "\trqfiles\" & FileName)
+        Dim SR As New IO.StreamReader(AppPath & mGlobal.version & "\trqfiles\" & FileName)
         ChartArray = Split(SR.ReadToEnd, vbCrLf)
         SR.Close()
         'remove blank lines
@@ -96,7 +96,7 @@ Partial Public Class TrqChart
             BitmapBG = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         Else
             _bScale = False
-            BitmapBG = New Bitmap(CountMax * multiplyValue, PictureBox1.Height)
+            BitmapBG = New Bitmap(CInt(CountMax * multiplyValue), PictureBox1.Height)
         End If
         Graphics = Drawing.Graphics.FromImage(BitmapBG)
         Dim BG As New SolidBrush(Color.White)
@@ -136,7 +136,7 @@ L0:
                 Msg = Format(i, "0") & " lbft"
                 Graphics.DrawString(Msg, BlackFont, BlackBrush, 0, zeroY - i * YScale)
             End If
-            Graphics.DrawLine(Pen, 0, zeroY - (i * YScale), BitmapBG.Width, zeroY - (i * YScale))
+            Graphics.DrawLine(Pen, 0, CSng(zeroY - (i * YScale)), BitmapBG.Width, CSng(zeroY - (i * YScale)))
         Next
         'end TRQ lines
 
@@ -146,7 +146,7 @@ L0:
             Dim num As Int32 = Math.Floor((TrqMax - 20) / 10) * 10 + 10
             Msg = Format(num, "0") & " lbft"
             Graphics.DrawString(Msg, BlackFont, BlackBrush, 0, zeroY - (num * YScale))
-            Graphics.DrawLine(GrayPen, 0, zeroY - (num * YScale), BitmapBG.Width, zeroY - (num * YScale))
+            Graphics.DrawLine(GrayPen, 0, CSng(zeroY - (num * YScale)), BitmapBG.Width, CSng(zeroY - (num * YScale)))
         End If
 
         Pen.Color = Color.Black
@@ -203,11 +203,32 @@ L0:
 
         YScale = zeroY / TrqMax
         For i As Int32 = 0 To TrqMax + 100 Step 100
-            Graphics.DrawLine(GrayPen, 0, zeroY - (i * YScale), BitmapBG.Width, zeroY - (i * YScale))
+            Graphics.DrawLine(GrayPen, 0, CSng(zeroY - (i * YScale)), BitmapBG.Width, CSng(zeroY - (i * YScale)))
         Next
         Graphics.DrawLine(BlackPen, 0, 0, BitmapBG.Width, 0)
         ' end grid
         HScroll.Maximum = (BitmapBG.Width - PictureBox1.Width) / 20 + 1
+    End Sub
+
+    ''' <summary>
+    ''' Each row's torque against its turns, on the scales DrawChartBackground set. Consecutive rows
+    ''' of one direction are joined: RH red, LH blue.
+    ''' </summary>
+    Private Sub DrawChart()
+        Dim zeroY As Int32 = PictureBox1.Height - 15
+        If Machine.DPI >= 192 Then zeroY -= 15
+
+        '0CNT	1DIR	2TRQ
+        Dim A(), P() As String
+        Dim linePen As Pen
+        For i As Int32 = 2 To UBound(ChartArray)
+            P = Split(ChartArray(i - 1), vbTab)
+            A = Split(ChartArray(i), vbTab)
+            If Val(A(1)) = Val(P(1)) Then
+                If Val(A(1)) = Machine.RH Then linePen = RedPen Else linePen = BluPen
+                Graphics.DrawLine(linePen, CSng((Val(P(0)) + ShiftX) * spacing), CSng(zeroY - Val(P(2)) * YScale), CSng((Val(A(0)) + ShiftX) * spacing), CSng(zeroY - Val(A(2)) * YScale))
+            End If
+        Next
     End Sub
 
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint

@@ -110,6 +110,10 @@ Public Class TurnGauge
 
     End Sub
 
+    Private Sub TurnGauge_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ResizeControl()
+    End Sub
+
     ' This is called during OnResize to make sure all the controls are positioned, even if missing from the designer
     Public Sub ResizeControl()
         pnlLHMax.Height = Me.Height

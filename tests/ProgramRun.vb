@@ -1,0 +1,74 @@
+''' <summary>
+''' Runs the program as Main does, on a thread of its own, over a data folder that the test writes
+''' first; the test reaches its window through Ui.
+''' </summary>
+Public Class ProgramRun
+    Implements IDisposable
+
+    Private ReadOnly _thread As Thread
+
+    Public Shared ReadOnly Folder As String = Path.GetDirectoryName(GetType(ProgramRun).Assembly.Location) & "/"
+    Public Shared ReadOnly DataFolder As String = Folder & "Data/"
+
+    ''' <summary>
+    ''' A fresh data folder: the shipped settings and strings, and the files given as name, lines.
+    ''' </summary>
+    Public Shared Sub WriteData(ByVal ParamArray files() As Object)
+        For Each name As String In Directory.GetFiles(DataFolder)
+            If Not name.EndsWith("strings.English.txt") Then File.Delete(name)
+        Next
+        File.WriteAllLines(DataFolder & "settings.txt", {"[Settings]", "Language=English", "ControllerPort=COM1", "GPSPort=COM1", "GPSBaud=4800", "GPSRadius=50", "DataPort=NONE", "DefaultLimit=150"})
+        For i As Integer = 0 To files.Length - 1 Step 2
+            File.WriteAllLines(DataFolder & CStr(files(i)), CType(files(i + 1), String()))
+        Next
+    End Sub
+
+    Public Sub New()
+        Environment.CurrentDirectory = Folder
+        Valves = Nothing
+        _thread = New Thread(AddressOf Vitals_Mobile.Main.Main)
+        _thread.SetApartmentState(ApartmentState.STA)
+        _thread.Start()
+        ' The window's Load reads the data last.
+        WaitFor(Function() Valves IsNot Nothing)
+        Ui(Sub() Application.DoEvents())
+    End Sub
+
+    Public Shared Sub Ui(ByVal action As Action)
+        frmMain.Invoke(action)
+    End Sub
+
+    Public Shared Function Ui(Of T)(ByVal getValue As Func(Of T)) As T
+        Return CType(frmMain.Invoke(getValue), T)
+    End Function
+
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until condition()
+            If Now > until Then Throw New TimeoutException("condition not met in " & seconds & " s")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' A press held until the button's timer raises Tap, as a finger on the screen does.
+    ''' </summary>
+    Public Shared Sub Press(ByVal button As Control)
+        Ui(Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}))
+        Thread.Sleep(300)
+        Ui(Sub() GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}))
+    End Sub
+
+    ''' <summary>
+    ''' The topmost of the main window's screens.
+    ''' </summary>
+    Public Shared Function Front() As Control
+        Return Ui(Function() frmMain.Controls(0))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui(Sub() frmMain.Close())
+        _thread.Join(20000)
+    End Sub
+
+End Class
