@@ -26,11 +26,14 @@ Public Class ProgramRun
     Public Sub New()
         Environment.CurrentDirectory = Folder
         Valves = Nothing
+        MACHINEID = 0
         _thread = New Thread(AddressOf Vitals_Mobile.Main.Main)
         _thread.SetApartmentState(ApartmentState.STA)
         _thread.Start()
         ' The window's Load reads the data last.
-        WaitFor(Function() Valves IsNot Nothing)
+        Do While Valves Is Nothing
+            Thread.Sleep(50)
+        Loop
         Ui(Sub() Application.DoEvents())
     End Sub
 
@@ -42,9 +45,12 @@ Public Class ProgramRun
         Return CType(frmMain.Invoke(getValue), T)
     End Function
 
+    ''' <summary>
+    ''' Waits until the condition, looked at between the window's events, holds.
+    ''' </summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim until As Date = Now.AddSeconds(seconds)
-        Do Until condition()
+        Do Until Ui(condition)
             If Now > until Then Throw New TimeoutException("condition not met in " & seconds & " s")
             Thread.Sleep(50)
         Loop
@@ -54,9 +60,16 @@ Public Class ProgramRun
     ''' A press held until the button's timer raises Tap, as a finger on the screen does.
     ''' </summary>
     Public Shared Sub Press(ByVal button As Control)
-        Ui(Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}))
+        Raise(button, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
         Thread.Sleep(300)
-        Ui(Sub() GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)}))
+        Raise(button, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+    End Sub
+
+    ''' <summary>
+    ''' A control's own event, as the window system raises it: OnClick, OnMouseDown...
+    ''' </summary>
+    Public Shared Sub Raise(ByVal target As Control, ByVal onEvent As String, ByVal e As EventArgs)
+        Ui(Sub() GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {e}))
     End Sub
 
     ''' <summary>

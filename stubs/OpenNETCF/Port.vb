@@ -46,10 +46,14 @@ Namespace OpenNETCF.IO.Serial
 
         Public Sub Close()
             If _writer Is Nothing Then Exit Sub
-            _writer.Close()
-            _reader.Close()
+            Dim writer As FileStream = _writer
             _writer = Nothing
+            _reader.Close()
             _reader = Nothing
+            Try
+                writer.Close()
+            Catch ex As IOException
+            End Try
         End Sub
 
         ''' <summary>
@@ -66,8 +70,13 @@ Namespace OpenNETCF.IO.Serial
 
         Public WriteOnly Property Output() As Byte()
             Set(ByVal value As Byte())
-                _writer.Write(value, 0, value.Length)
-                _writer.Flush()
+                ' A serial line takes what is written whether a device listens or not; a
+                ' pseudo-terminal whose other side has gone refuses it.
+                Try
+                    _writer.Write(value, 0, value.Length)
+                    _writer.Flush()
+                Catch ex As IOException
+                End Try
             End Set
         End Property
 
