@@ -17,6 +17,9 @@ Public Class ProgramRun
         For Each name As String In Directory.GetFiles(DataFolder)
             If Not name.EndsWith("strings.English.txt") Then File.Delete(name)
         Next
+        For Each name As String In Directory.GetDirectories(DataFolder)
+            Directory.Delete(name, True)
+        Next
         File.WriteAllLines(DataFolder & "settings.txt", {"[Settings]", "Language=English", "ControllerPort=COM1", "GPSPort=COM1", "GPSBaud=4800", "GPSRadius=50", "DataPort=NONE", "DefaultLimit=150"})
         For i As Integer = 0 To files.Length - 1 Step 2
             File.WriteAllLines(DataFolder & CStr(files(i)), CType(files(i + 1), String()))
