@@ -129,7 +129,8 @@ Public Class Controller
 
     Private Sub ShowMachine()
         lblMachine.Text = GetMachineName()
-        TurnGauge.Value = (COUNT - ZEROCOUNT) / CPT
+        ' CPT is the machine's own; there is none before a machine answers.
+        If MACHINEID <> 0 Then TurnGauge.Value = (COUNT - ZEROCOUNT) / CPT
         lblTorque.Text = TRQ & " lbft"
         cbLimit.Value = LIMIT
         cbMode.Value = MODE
@@ -191,6 +192,8 @@ Public Class Controller
     End Sub
 
     Private Sub cbMode_Tap() Handles cbMode.Tap
+        ' The modes are loaded when the port first opens.
+        If MODES Is Nothing Then Exit Sub
         Dim i As Integer = (Array.IndexOf(MODES, MODE) + 1) Mod MODES.Length
         ' A trailing line break in modes.dat leaves an empty last entry.
         If MODES(i) = "" Then i = 0

@@ -82,8 +82,15 @@ Public Class ProgramRun
         Return Ui(Function() frmMain.Controls(0))
     End Function
 
+    ''' <summary>
+    ''' Whether Main has returned, its clean-up done.
+    ''' </summary>
+    Public Function Ended() As Boolean
+        Return _thread.Join(20000)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        Ui(Sub() frmMain.Close())
+        If _thread.IsAlive Then Ui(Sub() frmMain.Close())
         _thread.Join(20000)
     End Sub
 
