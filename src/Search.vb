@@ -109,8 +109,7 @@ Module Search
                         thisValve.Longitude = ValveLon
                         Try
                             ' Distance is the key, so a second valve at exactly the same distance
-                            ' throws here. That valve is left out, and the log calls record
-                            ' nothing.
+                            ' throws here. That valve is left out, and the log records it.
                             returnList.Add(FeetApart, thisValve)
                         Catch ex As Exception
                             LogItem(thisValve.ValveID & " " & ex.Message)

@@ -158,12 +158,12 @@ Module Settings
                                 DesktopVersion = Variablevalue
                             Case "LockValves"
                                 LockValvesStr = Variablevalue
-                                ' A stored "False" sets LockValves to True, and any other value
-                                ' sets it to False.
+                                ' A stored "False" sets LockValves to False, and any other value
+                                ' sets it to True.
                                 If LockValvesStr = "False" Then
-                                    LockValves = True
-                                Else
                                     LockValves = False
+                                Else
+                                    LockValves = True
                                 End If
                             Case "Language"
                                 currentLang = Variablevalue

@@ -28,8 +28,10 @@ Public Class ProgramRun
 
     Public Sub New()
         Environment.CurrentDirectory = Folder
+        ' What a new process starts with, where Reset leaves it.
         Valves = Nothing
         MACHINEID = 0
+        SETPTATTEMPT = 0
         _thread = New Thread(AddressOf Vitals_Mobile.Main.Main)
         _thread.SetApartmentState(ApartmentState.STA)
         _thread.Start()
