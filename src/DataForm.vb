@@ -41,7 +41,10 @@ Public Class DataForm
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         If ActivityIndex = 0 Then
-            Dim activity As String = _valveID & "^" & Now.ToString("yyyy/MM/dd HH:mm", System.Globalization.CultureInfo.InvariantCulture) & "^" & fMain.Controller.TurnGauge.TotalTurns & "^" & LIMIT
+            ' Before a machine has answered there are no counts a turn, and no turns.
+            Dim turns As Decimal = 0
+            If CPT <> 0 Then turns = fMain.Controller.TurnGauge.TotalTurns
+            Dim activity As String = _valveID & "^" & Now.ToString("yyyy/MM/dd HH:mm", System.Globalization.CultureInfo.InvariantCulture) & "^" & turns & "^" & LIMIT
             ReDim Preserve Activities(UBound(Activities) + 1)
             Activities(UBound(Activities)) = activity
             nbrActivities += 1

@@ -32,6 +32,7 @@ Public Class ProgramRun
         Valves = Nothing
         MACHINEID = 0
         SETPTATTEMPT = 0
+        CPT = 0
         _thread = New Thread(AddressOf Vitals_Mobile.Main.Main)
         _thread.SetApartmentState(ApartmentState.STA)
         _thread.Start()

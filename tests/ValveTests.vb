@@ -123,6 +123,10 @@ Public Class ValveTests
             ProgramRun.Ui(Sub() about.btnOK.PerformClick())
             ProgramRun.WaitFor(Function() frmMain.DataForm Is frmMain.Controls(0))
             Assert.Equal("V3", ProgramRun.Ui(Function() frmMain.DataForm.lblValveID.Text))
+
+            ' With no machine run, Save records no turns.
+            ProgramRun.Ui(Sub() frmMain.DataForm.btnSave.PerformClick())
+            Assert.EndsWith("^0^150", File.ReadAllLines(ProgramRun.DataFolder & "activities.txt").Last())
         End Using
     End Sub
 
