@@ -59,7 +59,7 @@ Partial Class fMain
         Me.btnController.Name = "btnController"
         Me.btnController.Size = New System.Drawing.Size(200, 30)
         Me.btnController.TabIndex = 0
-        Me.btnController.Text = "Controller"
+        Me.btnController.Text = Translation.Translate("Controller")
         '
         'btnActivities
         '
@@ -67,7 +67,7 @@ Partial Class fMain
         Me.btnActivities.Name = "btnActivities"
         Me.btnActivities.Size = New System.Drawing.Size(200, 30)
         Me.btnActivities.TabIndex = 1
-        Me.btnActivities.Text = "Activities"
+        Me.btnActivities.Text = Translation.Translate("Activities")
         '
         'btnGPSSearch
         '
@@ -75,7 +75,7 @@ Partial Class fMain
         Me.btnGPSSearch.Name = "btnGPSSearch"
         Me.btnGPSSearch.Size = New System.Drawing.Size(200, 30)
         Me.btnGPSSearch.TabIndex = 2
-        Me.btnGPSSearch.Text = "GPS Search"
+        Me.btnGPSSearch.Text = Translation.Translate("GPS Search")
         '
         'btnDataTransfer
         '
@@ -83,7 +83,7 @@ Partial Class fMain
         Me.btnDataTransfer.Name = "btnDataTransfer"
         Me.btnDataTransfer.Size = New System.Drawing.Size(200, 30)
         Me.btnDataTransfer.TabIndex = 3
-        Me.btnDataTransfer.Text = "Data Transfer"
+        Me.btnDataTransfer.Text = Translation.Translate("Data Transfer")
         '
         'btnAbout
         '
@@ -91,7 +91,7 @@ Partial Class fMain
         Me.btnAbout.Name = "btnAbout"
         Me.btnAbout.Size = New System.Drawing.Size(200, 30)
         Me.btnAbout.TabIndex = 4
-        Me.btnAbout.Text = "About"
+        Me.btnAbout.Text = Translation.Translate("About")
         '
         'txtFind
         '
@@ -106,7 +106,7 @@ Partial Class fMain
         Me.btnFind.Name = "btnFind"
         Me.btnFind.Size = New System.Drawing.Size(65, 27)
         Me.btnFind.TabIndex = 6
-        Me.btnFind.Text = "Find"
+        Me.btnFind.Text = Translation.Translate("Find")
         '
         'lstFind
         '
