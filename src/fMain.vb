@@ -24,7 +24,6 @@ Public Class fMain
         Settings.GetSettings(False)
         LoadData()
         GpsControl1.OpenGPS()
-        pnlMenu.BringToFront()
     End Sub
 
     Private Sub fMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -62,26 +62,26 @@ Module mGlobal
             FileMoveSafe(backup, Path.ChangeExtension(backup, ".txt"))
         Next
 
-        Dim lines As List(Of String) = ReadDataFile(folder & "valves.txt")
-        NumValves = lines.Count - 1
+        Dim lines As String() = ReadDataFile(folder & "valves.txt", True)
+        NumValves = lines.Length - 1
         Valves = lines.Take(MaxValvesArray + 1).ToArray()
-        lines = ReadDataFile(folder & "activities.txt")
-        nbrActivities = lines.Count - 1
-        Activities = lines.ToArray()
-        GPS = ReadDataFile(folder & "gps.txt").Where(Function(line) line <> "").ToArray()
+        Activities = ReadDataFile(folder & "activities.txt", True)
+        nbrActivities = Activities.Length - 1
+        GPS = ReadDataFile(folder & "gps.txt", False)
 
         File.WriteAllText(folder & "db.lock", "")
     End Sub
 
     ''' <summary>
-    ''' The file's lines less the empty ones; a missing file gives one empty line.
+    ''' The file's lines less the empty ones. Where line 0 is a header, a missing file gives an
+    ''' empty line 0.
     ''' </summary>
-    Private Function ReadDataFile(ByVal fileName As String) As List(Of String)
+    Private Function ReadDataFile(ByVal fileName As String, ByVal hasHeader As Boolean) As String()
         Dim lines As New List(Of String)
         If File.Exists(fileName) Then lines.AddRange(File.ReadAllLines(fileName, System.Text.Encoding.Default))
         lines.RemoveAll(Function(line) line = "")
-        If lines.Count = 0 Then lines.Add("")
-        Return lines
+        If hasHeader And lines.Count = 0 Then lines.Add("")
+        Return lines.ToArray()
     End Function
 
     Public Sub UnlockDatabase()
