@@ -94,7 +94,8 @@ Public Class ProgramRun
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If _thread.IsAlive Then Ui(Sub() frmMain.Close())
-        _thread.Join(20000)
+        ' A program left running would answer the next test's devices.
+        If Not _thread.Join(20000) Then Throw New TimeoutException("the program did not end")
     End Sub
 
 End Class

@@ -82,6 +82,7 @@ Public Class ValveTests
             ProgramRun.Raise(about.chkValves, "OnClick", EventArgs.Empty)
             Assert.Equal(0, ProgramRun.Ui(Function() about.lbNoActivityValves.Items.Count))
             ProgramRun.Ui(Sub() about.btnCancel.PerformClick())
+            ProgramRun.WaitFor(Function() Not about.Visible)
         End Using
     End Sub
 
