@@ -60,6 +60,8 @@ Public Class Controller
                 Exit Sub
             End Try
         End Try
+        ' The machine's silence counts from the open, so that it can answer again after a loss.
+        TIMEOUT = 0
         If Not _opened Then
             _opened = True
             LoadModes()

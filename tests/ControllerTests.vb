@@ -95,7 +95,7 @@ Public Class ControllerTests
     End Sub
 
     <Fact>
-    Public Sub SilentMachineClosesThePortAndClearsTheMachine()
+    Public Sub SilentMachineClosesThePortAndClearsTheMachineTillItAnswersAgain()
         ProgramRun.WriteData()
         Using run As New ProgramRun
             Dim controller As Controller
@@ -107,6 +107,11 @@ Public Class ControllerTests
             Assert.False(controller.OpenNetCFPort.IsOpen)
             Assert.Equal("N/A", ProgramRun.Ui(Function() controller.lblMachine.Text))
             Assert.Equal("Connection lost", ProgramRun.Ui(Function() controller.lblStatus.Text))
+
+            ' The machine back, the link is found again.
+            Using machine As New StandIn("COM1", "machine 3 4")
+                ProgramRun.WaitFor(Function() MACHINEID = 3 And Not lostCOM)
+            End Using
         End Using
     End Sub
 
