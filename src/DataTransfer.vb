@@ -98,8 +98,8 @@ Public Class DataTransfer
 
     Public Shared Function DirectoryCopy(ByVal sourceDirName As String, ByVal destDirName As String, ByVal copySubDirs As Boolean) As Boolean
 
-        ' Returns False if an exception occurs at this level, and the destination may then be
-        ' partly copied.
+        ' Returns False if an exception occurs at this level or in a subfolder, and the
+        ' destination may then be partly copied.
         Try
             ' Get the subdirectories for the specified directory.
             Dim dir As New DirectoryInfo(sourceDirName)
@@ -132,8 +132,8 @@ Public Class DataTransfer
                 For Each subdir As DirectoryInfo In dirs
                     Dim temppath As String = Path.Combine(destDirName, _
                         subdir.Name)
-                    DirectoryCopy(subdir.FullName, temppath, _
-                        copySubDirs)
+                    If Not DirectoryCopy(subdir.FullName, temppath, _
+                        copySubDirs) Then Return False
                 Next
             End If
 

@@ -109,4 +109,14 @@ Public Class DataTransferTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ACopyThatFailsInASubfolderFails()
+        ' The destination holds a file where the source has the folder trqfiles.
+        Directory.CreateDirectory(FlashDrive & "from/trqfiles")
+        File.WriteAllText(FlashDrive & "from/trqfiles/run.txt", "")
+        Directory.CreateDirectory(FlashDrive & "to")
+        File.WriteAllText(FlashDrive & "to/trqfiles", "")
+        Assert.False(DataTransfer.DirectoryCopy(FlashDrive & "from", FlashDrive & "to", True))
+    End Sub
+
 End Class
