@@ -63,6 +63,7 @@ Module Translation
                 End While
                 objReader.Close()
                 _loaded = True
+                Cursor.Current = Cursors.Default
                 Return True
             Else
                 Throw New Exception

@@ -40,6 +40,7 @@ Public Class SettingsTests
                 Assert.Equal("Main Menu", ProgramRun.Ui(Function() CStr(fMain.Controller.btnMenu.Tag)))
                 Assert.Equal("Menu", Translation.ReverseTranslate("Main Menu"))
                 Assert.Equal("Not a caption", Translation.Translate("Not a caption"))
+                Assert.Same(Cursors.Default, Cursor.Current)
             End Using
         Finally
             File.WriteAllLines(strings, shipped)
