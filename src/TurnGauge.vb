@@ -76,7 +76,7 @@ Public Class TurnGauge
         End Get
         Set(ByVal value As String)
             ' An empty caption hides the zero label and whitens the background. Any other caption
-            ' shows it on black.
+            ' shows it on black, the labels' text then white.
             If pCaption <> value Then
                 lblZero.Text = value
                 If value = "" Then
@@ -88,6 +88,9 @@ Public Class TurnGauge
                     Me.BackColor = Color.Black
 
                 End If
+                lblZero.ForeColor = If(value = "", Color.Black, Color.White)
+                lblLH.ForeColor = lblZero.ForeColor
+                lblRH.ForeColor = lblZero.ForeColor
 
                 pCaption = value
             End If
@@ -104,6 +107,8 @@ Public Class TurnGauge
     Public Sub Reset()
         _lhMax = 0
         _rhMax = 0
+        pPeakValue = 0
+        peakcount = 0
         ' Maxima are zeroed first so that all three markers return to the midpoint and both labels
         ' show 0.
         Value = 0
@@ -139,7 +144,7 @@ Public Class TurnGauge
         pnlPos.Left = _midPoint - pnlPos.Width / 2
 
         If Machine.DPI >= 192 Then
-            Dim lblfont As New Font("Tahoma", 12, FontStyle.Regular)
+            Static lblfont As New Font("Tahoma", 12, FontStyle.Regular)
             lblZero.Font = lblfont
             lblLH.Font = lblfont
             lblRH.Font = lblfont
