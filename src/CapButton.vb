@@ -46,8 +46,11 @@ Public Class CapButton
 
     Private Sub CapButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         Label1.Font = Me.Font
-        ' Value text is one and a half times the caption size, so 10 pt gives 15 pt.
-        Label2.Font = New Font(Me.Font.Name, CSng(Me.Font.Size * 1.5), FontStyle.Bold)
+        ' Value text is one and a half times the caption size, so 10 pt gives 15 pt. A new font
+        ' is made only when the caption's font has changed.
+        If Label2.Font.Name <> Me.Font.Name Or Label2.Font.Size <> CSng(Me.Font.Size * 1.5) Then
+            Label2.Font = New Font(Me.Font.Name, CSng(Me.Font.Size * 1.5), FontStyle.Bold)
+        End If
     End Sub
 
     Private Sub CapButton_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize

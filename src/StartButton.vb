@@ -24,9 +24,11 @@ Public Class StartButton
         xLoc = CInt((Me.Width - e.Graphics.MeasureString(CStr(Me.Tag), Me.Font).Width) / 2)
         yLoc = CInt((Me.Height - e.Graphics.MeasureString(CStr(Me.Tag), Me.Font).Height) / 2)
 
-        e.Graphics.DrawString(CStr(Me.Tag), Me.Font, _
-            New System.Drawing.SolidBrush(Me.ForeColor), _
-            CSng(xLoc), CSng(yLoc))
+        Using textBrush As New System.Drawing.SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(CStr(Me.Tag), Me.Font, _
+                textBrush, _
+                CSng(xLoc), CSng(yLoc))
+        End Using
     End Sub
 
 

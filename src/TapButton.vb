@@ -57,9 +57,11 @@ Public Class TapButton
         xLoc = CInt((Me.Width - e.Graphics.MeasureString(CStr(Me.Tag), Me.Font).Width) / 2)
         yLoc = CInt((Me.Height - e.Graphics.MeasureString(CStr(Me.Tag), Me.Font).Height) / 2)
 
-        e.Graphics.DrawString(CStr(Me.Tag), Me.Font, _
-            New System.Drawing.SolidBrush(Me.ForeColor), _
-            CSng(xLoc), CSng(yLoc))
+        Using textBrush As New System.Drawing.SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(CStr(Me.Tag), Me.Font, _
+                textBrush, _
+                CSng(xLoc), CSng(yLoc))
+        End Using
     End Sub
 
     Private Sub TapButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
