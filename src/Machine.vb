@@ -650,7 +650,7 @@ Module Machine
 
         Dim startTick As Integer = Environment.TickCount
 
-        While (Environment.TickCount - startTick) < ms
+        While ((CLng(Environment.TickCount) - startTick) And &HFFFFFFFFL) < ms
 
             Application.DoEvents()
 
@@ -812,7 +812,7 @@ Module Machine
         End Select
 
         ' The value is sent at most once per 100 ms. Calls in between only update ADCLIMIT.
-        If Math.Abs(Environment.TickCount - RH0) > 100 Then
+        If Math.Abs(CLng(Environment.TickCount) - RH0) > 100 Then
             SerialPort_Send("L" & ADCLIMIT & "$")
             RH0 = Environment.TickCount
 
@@ -981,6 +981,7 @@ Module Machine
 
         ' A trailing CRLF leaves an empty last entry.
         MODES = Split(sr.ReadToEnd, vbCrLf)
+        sr.Close()
 
     End Sub
 
