@@ -33,8 +33,8 @@ Partial Public Class TrqChart
 
     ''' <summary>
     ''' Reads a tab-separated torque log and redraws the whole chart. Any error, such as a missing
-    ''' file, a row with fewer than three fields or an all-blank file, hides the chart and the
-    ''' scrollbar.
+    ''' file, a row with fewer than three fields, an all-blank file or a first line that is not the
+    ''' header, hides the chart and the scrollbar.
     ''' </summary>
     Public Sub LoadChart(ByVal FileName As String)
         On Error GoTo L0
@@ -66,6 +66,7 @@ Partial Public Class TrqChart
             Next
         Else
             PictureBox1.Visible = False
+            GoTo L0
         End If
         ' Adds 20 lbft of headroom above the peak. The label subtracts it again to show the real
         ' peak.
@@ -87,7 +88,11 @@ Partial Public Class TrqChart
             ShiftX = -CountMin
         End If
         BitmapLeft = 0
+        _bScale = True
         If Machine.DPI >= 192 Then multiplyValue = 14
+        ' The previous chart's drawing is released before the new one is made.
+        If Graphics IsNot Nothing Then Graphics.Dispose()
+        If BitmapBG IsNot Nothing Then BitmapBG.Dispose()
         ' A chart that fits is scaled to the panel width. A wider one gets multiplyValue pixels
         ' per turn and scrolls, so 100 turns at 10 px gives a 1000 px bitmap.
         If CountMax <= 30 Then
@@ -101,6 +106,7 @@ Partial Public Class TrqChart
         Graphics = Drawing.Graphics.FromImage(BitmapBG)
         Dim BG As New SolidBrush(Color.White)
         Graphics.FillRectangle(BG, 0, 0, BitmapBG.Width, BitmapBG.Height)
+        BG.Dispose()
         ' The grid goes down first, and the torque labels go last so they sit on top of the plot.
         DrawChartBackground()
         DrawChart()
@@ -151,6 +157,9 @@ L0:
 
         Pen.Color = Color.Black
         Graphics.DrawLine(Pen, 0, 0, BitmapBG.Width, 0)
+        BlackFont.Dispose()
+        BlackBrush.Dispose()
+        GrayPen.Dispose()
     End Sub
 
     Private Sub DrawChartBackground()
@@ -208,6 +217,12 @@ L0:
         Graphics.DrawLine(BlackPen, 0, 0, BitmapBG.Width, 0)
         ' end grid
         HScroll.Maximum = (BitmapBG.Width - PictureBox1.Width) / 20 + 1
+        BlackBrush.Dispose()
+        RedBrush.Dispose()
+        LightGrayPen.Dispose()
+        GrayPen.Dispose()
+        BlackPen.Dispose()
+        BlackFont.Dispose()
     End Sub
 
     ''' <summary>
