@@ -69,7 +69,7 @@ Module Search
 
         Dim returnList As New SortedList(Of Decimal, cGPS)
         Dim deg2radians As Decimal = CDec(Math.PI / 180)
-        Dim earthRadiusInMeters As Decimal = 6378.137D
+        Dim earthRadiusInKilometers As Decimal = 6378.137D
         Array.Sort(GPS)
         For i As Integer = 0 To UBound(GPS)
             If i = 0 OrElse i > 0 AndAlso GPS(i) <> GPS(i - 1) Then
@@ -85,7 +85,7 @@ Module Search
 
                     Dim halfChord As Decimal = ((Math.Sin(CDbl(dLat1 / 2)) ^ 2) + Math.Cos(CDbl(ValveLat * deg2radians)) * Math.Cos(currentLat * deg2radians) * (Math.Sin(CDbl(dLon1 / 2)) ^ 2))
                     Dim angularDistance As Decimal = CDec(2 * Math.Atan2(Math.Sqrt(halfChord), Math.Sqrt(1 - halfChord)))
-                    Dim distance As Decimal = angularDistance * earthRadiusInMeters
+                    Dim distance As Decimal = angularDistance * earthRadiusInKilometers
                     ' Angular distance times 6378.137 times 3280.8399 gives feet. For example,
                     ' 0.0001 radians gives about 0.638, which becomes about 2093 feet.
                     Dim FeetApart As Decimal = CDec(distance * 3280.8399)
@@ -133,7 +133,7 @@ Module Search
         End If
 
         Dim deg2radians As Decimal = CDec(Math.PI / 180)
-        Dim earthRadiusInMeters As Decimal = 6378.137D
+        Dim earthRadiusInKilometers As Decimal = 6378.137D
 
         For i As Integer = 0 To UBound(GPS)
             If i = 0 OrElse i > 0 AndAlso GPS(i) <> GPS(i - 1) Then
@@ -149,7 +149,7 @@ Module Search
 
                         Dim halfChord As Decimal = ((Math.Sin(CDbl(dlat / 2)) ^ 2) + Math.Cos(CDbl(ValveLat * deg2radians)) * Math.Cos(currentLat * deg2radians) * (Math.Sin(CDbl(dLon / 2)) ^ 2))
                         Dim angularDistance As Decimal = CDec(2 * Math.Atan2(Math.Sqrt(halfChord), Math.Sqrt(1 - halfChord)))
-                        Dim distance As Decimal = angularDistance * earthRadiusInMeters
+                        Dim distance As Decimal = angularDistance * earthRadiusInKilometers
                         FeetApart = distance * 3280.8399
                     End If
                 End If
