@@ -35,15 +35,15 @@ Module Search
             Dim objReader As New StreamReader(AppPath & "Data\valves.txt")
             Dim line As Integer = 0
             While True
-                OneVavle = objReader.ReadLine()
+                OneValve = objReader.ReadLine()
                 ' ReadLine returns Nothing at end of file, and Nothing equals "" in Visual Basic,
                 ' so both a blank line and end of file end the scan.
-                If OneVavle = "" Then Exit While
+                If OneValve = "" Then Exit While
                 ' Line numbers count from 0. Lines up to MaxValvesArray are skipped because they
                 ' were already searched in memory.
-                If line > MaxValvesArray And Left(OneVavle, SearchLen) = SearchText Then
+                If line > MaxValvesArray And Left(OneValve, SearchLen) = SearchText Then
                     ReDim Preserve arr(NbrFound)
-                    arr(NbrFound) = Split(OneVavle, "^")(0)
+                    arr(NbrFound) = Split(OneValve, "^")(0)
                     NbrFound = NbrFound + 1
                     If NbrFound > 200 Then Exit While
                 End If

@@ -26,7 +26,7 @@ Module mGlobal
     ''' Valves holds at most this many valve lines; IDSearch reads the rest from the file.
     ''' </summary>
     Public MaxValvesArray As Integer = 2000
-    Public OneVavle As String
+    Public OneValve As String
 
     Public Sub GetAppPath()
         AppPath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\"
