@@ -127,7 +127,7 @@ Module Machine
         TIMEOUT = TIMEOUT + 1
         ' TIMEOUT rises by one per call. Once it exceeds 10, the link counts as lost: the machine
         ' ID is cleared, a stop is sent and the port is closed.
-        If TIMEOUT > CM_FORWARD Then
+        If TIMEOUT > 10 Then
             MACHINEID = 0
             STATUS = ST_STOPPED
             ' With keepCount the last count is kept across the disconnect; otherwise it is zeroed.
@@ -218,7 +218,7 @@ Module Machine
             CONTROLMODE = Int(CONTROLMODE / 10) * 10 'clear bit 0 (just make sure it is 0 or 10)
 
             ' ALLSTOP resets STOPTIME, so in standby the stop is resent every 20 cycles.
-            If STOPTIME Mod CM_REVERSE = 0 Then
+            If STOPTIME Mod 20 = 0 Then
                 ALLSTOP()
             End If
 
@@ -284,7 +284,7 @@ Module Machine
                     '-- push command mode forward, but must wait for TRQ to reach SETPT before moving on
                     CONTROLMODE += 1
 
-                Case 1
+                Case CM_BREAK + 1
 
                     '-- enter the loop leading to stopping the machine as it gets the appropriate torque.  Also self-corrects as it goes if it doesn't reach torque right away.
                     If DIRCUR = 1 Then
@@ -308,7 +308,7 @@ Module Machine
                         SETPTATTEMPT += 1
 
                         ' Back to step 0, which drives the opposite direction next.
-                        CONTROLMODE = 0 'CM_BREAK
+                        CONTROLMODE = CM_BREAK
 
                         ' The test gives up only when the setpoint is already at LIMIT and its
                         ' attempts are used up. INSUFTRQ then allows LimitUp in EXER.
@@ -846,7 +846,7 @@ Module Machine
 
         ALLOWLIMITINCR = False
 
-        CONTROLMODE = 0
+        CONTROLMODE = CM_BREAK
 
         COUNTMAX = 0
         COUNTMIN = 0
