@@ -799,7 +799,7 @@ Module Machine
     ''' </summary>
     Private Sub SETADCLIMIT(ByVal targetSetpoint As Integer)
 
-        Static RH0 As Integer
+        Static lastSentTick As Integer
 
         Select Case MACHINEID
             Case 1, 2
@@ -812,9 +812,9 @@ Module Machine
         End Select
 
         ' The value is sent at most once per 100 ms. Calls in between only update ADCLIMIT.
-        If Math.Abs(CLng(Environment.TickCount) - RH0) > 100 Then
+        If Math.Abs(CLng(Environment.TickCount) - lastSentTick) > 100 Then
             SerialPort_Send("L" & ADCLIMIT & "$")
-            RH0 = Environment.TickCount
+            lastSentTick = Environment.TickCount
 
         End If
 
