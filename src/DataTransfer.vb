@@ -361,9 +361,8 @@ Public Class DataTransfer
         End Try
     End Sub
     Public Sub SoftReset()
-        Dim pMachinName As String = Nothing
         ' A null state name leaves the reset flag to choose the state. POWER_FORCE requests an
         ' immediate reset.
-        SetSystemPowerState(pMachinName, POWER_STATE_RESET, POWER_FORCE)
+        SetSystemPowerState(Nothing, POWER_STATE_RESET, POWER_FORCE)
     End Sub
 End Class

@@ -64,22 +64,21 @@ Public Class GPSSearchControl
         lblCurrentLon.Text = CStr(Math.Round(CType(Me.Parent, fMain).GpsControl1.LonDec, 11))
 
         Dim valves As SortedList(Of Decimal, cGPS) = Vitals_Mobile.Search.GPSSearch()
-        Dim stackKey As String
+        Dim stackKey As Decimal
 
         Try
             Call WaitCursor()
             tvGPS.Nodes.Clear()
             tvGPS.BeginUpdate()
-            ' Each Decimal distance key is converted to String and back with CDec; SortedList
-            ' order lists the smallest distance first.
+            ' The keys are the distances; SortedList order lists the smallest distance first.
             For Each stackKey In valves.Keys
-                If valves(CDec(stackKey)).ToString = "" = False Then
-                    Dim node As TreeNode = tvGPS.Nodes.Add(valves(CDec(stackKey)).ValveID & " - " & Math.Round(CDec(stackKey), 1).ToString & " feet")
-                    node.Tag = (valves(CDec(stackKey)).ValveID)
-                    Dim subnode As TreeNode = node.Nodes.Add("Bearing " & valves(CDec(stackKey)).Bearing)
-                    subnode = node.Nodes.Add("HDOP " & valves(CDec(stackKey)).HDOP)
-                    subnode = node.Nodes.Add("Latitude " & valves(CDec(stackKey)).Latitude)
-                    subnode = node.Nodes.Add("Longitude " & valves(CDec(stackKey)).Longitude)
+                If valves(stackKey).ToString = "" = False Then
+                    Dim node As TreeNode = tvGPS.Nodes.Add(valves(stackKey).ValveID & " - " & Math.Round(stackKey, 1).ToString & " feet")
+                    node.Tag = (valves(stackKey).ValveID)
+                    node.Nodes.Add("Bearing " & valves(stackKey).Bearing)
+                    node.Nodes.Add("HDOP " & valves(stackKey).HDOP)
+                    node.Nodes.Add("Latitude " & valves(stackKey).Latitude)
+                    node.Nodes.Add("Longitude " & valves(stackKey).Longitude)
                 End If
             Next stackKey
             tvGPS.EndUpdate()

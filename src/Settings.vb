@@ -213,7 +213,6 @@ Module Settings
                     End If
                 End If
             Catch ex As Exception
-                Dim derp As Integer = 0
             Finally
                 Try
                     ReadFile.Close()
