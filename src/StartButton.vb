@@ -18,7 +18,7 @@ Public Class StartButton
         End Set
     End Property
 
-    Private Sub TapButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub StartButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim xLoc, yLoc As Integer
 
         xLoc = CInt((Me.Width - e.Graphics.MeasureString(CStr(Me.Tag), Me.Font).Width) / 2)
