@@ -32,7 +32,7 @@ Module Search
         ' than the in-memory array.
         If NbrFound <= 200 And NumValves > MaxValvesArray Then
             'Search remainder of Valves File, i.e. Not Currently in Array
-            Dim objReader As New StreamReader(AppPath & "Data\valves.txt")
+            Dim objReader As New StreamReader(AppPath & mGlobal.version & "\valves.txt")
             Dim line As Integer = 0
             While True
                 OneValve = objReader.ReadLine()
